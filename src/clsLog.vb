@@ -1,0 +1,208 @@
+Option Explicit On
+Imports System.IO  ' for File   
+Imports System.Text
+Public Class clsLog
+    Implements IDisposable
+
+    Private LogFile As String   '　ログファイル
+    Public LogText As String        '　ログベース
+
+
+
+    Public Sub New(ByVal FileName As String, Optional ByVal Delete As Boolean = False)
+
+        Try
+
+            LogFile = FileName
+
+            If LogFileExists() = False Then
+                '　ログファイルなし
+                LogFileCreate()
+            Else
+                If Delete Then
+                    LogFileDelete()
+                    LogFileCreate()
+                End If
+            End If
+            LogFileRead()
+        Catch ex As Exception
+        End Try
+
+    End Sub
+
+
+    '　ログ書きこみ
+
+    Public Sub WriteLog(ByVal strLog As String)
+
+        Dim strBuff() As String = LogText.Split(vbCrLf)
+        Dim Key As String
+
+        '　ログ行数判定
+        If strBuff.Length >= 1000 Then
+            Key = strLog & vbCrLf
+            For i = 0 To 998
+                Key = Key + strBuff(i)
+            Next
+        Else
+            Key = strLog & vbCrLf & LogText
+        End If
+
+        Key = Now & " " & Key
+
+        LogFileWrite(Key)
+
+        LogText = Key
+
+
+    End Sub
+
+    ' ログファイル存在確認
+
+    Private Function LogFileExists() As Boolean
+        Return File.Exists(Application.StartupPath & "\" & LogFile)
+
+    End Function
+
+    ' ログ作成
+
+    Private Function LogFileCreate() As Boolean
+
+        LogFileCreate = True
+
+        Dim LogFileObj As FileStream
+
+        Try
+            LogFileObj = File.Create(Application.StartupPath & "\" & LogFile)
+
+            If Not LogFileObj Is Nothing Then
+
+                LogFileObj.Close()
+
+                Dim disposable As IDisposable = LogFileObj
+                disposable.Dispose()
+
+            End If
+
+        Catch ex As Exception
+            LogFileCreate = False
+        End Try
+
+    End Function
+
+    ' ログ読み込み
+
+    Private Function LogFileRead() As Boolean
+
+        Try
+            Dim MyFile As New StreamReader(Application.StartupPath & "\" & LogFile, Encoding.GetEncoding("shift_jis"))
+            Try
+                LogText = MyFile.ReadToEnd()
+            Catch ex As Exception
+                Return False
+            Finally
+                If Not MyFile Is Nothing Then
+                    MyFile.Close()
+                    Dim disposable As IDisposable = MyFile
+                    disposable.Dispose()
+                End If
+            End Try
+            Return True
+
+        Catch ex As Exception
+            Return False
+        Finally
+
+        End Try
+    End Function
+
+    ' ログ他書き込み
+
+    Private Function LogFileWrite(ByVal strWrite As String) As Boolean
+
+        Dim blnRtn As Boolean = True
+        Try
+            Dim MyFile As New StreamWriter(Application.StartupPath & "\" & LogFile, False, Encoding.GetEncoding("shift_jis"))
+
+            Try
+                MyFile.Write(strWrite)
+            Catch ex As Exception
+                blnRtn = False
+            Finally
+                If Not MyFile Is Nothing Then
+                    '　強制クロース
+                    MyFile.Close()
+                    Dim disposable As IDisposable = MyFile
+                    disposable.Dispose()
+                End If
+            End Try
+
+        Catch ex As Exception
+            blnRtn = False
+        End Try
+
+        Return blnRtn
+    End Function
+
+
+    '　インストールなど確定した結果をログに残す
+
+    Public Function WriteResult(ByVal strWrite As String, Optional ByVal ClockingOn As Boolean = True) As Boolean
+        Dim blnRtn As Boolean = True
+        Try
+            Dim MyFile As New StreamWriter(Application.StartupPath & "\" & LogFile, True, Encoding.GetEncoding("shift_jis"))
+
+            Try
+                If ClockingOn Then strWrite = Now & " " & strWrite
+                MyFile.Write(strWrite & vbCrLf)
+            Catch ex As Exception
+                blnRtn = False
+            Finally
+                If Not MyFile Is Nothing Then
+                    '　強制クロース
+                    MyFile.Close()
+                    Dim disposable As IDisposable = MyFile
+                    disposable.Dispose()
+                End If
+            End Try
+
+        Catch ex As Exception
+            blnRtn = False
+        End Try
+
+        Return blnRtn
+
+    End Function
+
+    '　ログファイル削除
+
+    Private Sub LogFileDelete()
+
+        Try
+
+            File.Delete(Application.StartupPath & "\" & LogFile)
+
+        Catch ex As Exception
+            MessageBox.Show("ログ", "ログ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        End Try
+
+    End Sub
+
+    Private disposedValue As Boolean
+
+    ' IDisposable
+    Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+        If Not Me.disposedValue Then
+        End If
+        Me.disposedValue = True
+    End Sub
+
+#Region " IDisposable サポート "
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+#End Region
+
+End Class
