@@ -111,7 +111,7 @@ Public Class fPassWord
             Else
                 ' The expiry shown is the stored publish day plus seven days, the same span as for
                 ' a new serial.
-                lblDate.Text = Format(DateAdd(DateInterval.Day, 7, dr.Item("PublishDay").ToString), "yyyy年MM月dd") & " まで"
+                lblDate.Text = Format(DateAdd(DateInterval.Day, 7, CDate(dr.Item("PublishDay").ToString)), "yyyy年MM月dd") & " まで"
                 txtSerialKey.Text = SYMBOL & dr.Item("SerialNo").ToString
             End If
 
