@@ -35,14 +35,14 @@ Public Class clsLog
 
     Public Sub WriteLog(ByVal strLog As String)
 
-        Dim strBuff() As String = LogText.Split(vbCrLf)
+        Dim strBuff() As String = LogText.Split(New String() {vbCrLf}, StringSplitOptions.None)
         Dim Key As String
 
         '　ログ行数判定
         If strBuff.Length >= 1000 Then
             Key = strLog & vbCrLf
             For i = 0 To 998
-                Key = Key + strBuff(i)
+                Key = Key + strBuff(i) + vbCrLf
             Next
         Else
             Key = strLog & vbCrLf & LogText
