@@ -33,13 +33,13 @@ Partial Class frmSettingSubPC
         Me.pnlSubPC.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
         Me.pnlSubPC.Location = New System.Drawing.Point(6, 6)
         Me.pnlSubPC.Name = "pnlSubPC"
-        Me.pnlSubPC.Size = New System.Drawing.Size(350, 270)
+        Me.pnlSubPC.Size = New System.Drawing.Size(350, 285)
         Me.pnlSubPC.TabIndex = 0
         Me.pnlSubPC.WrapContents = False
         '
         'btnOK
         '
-        Me.btnOK.Location = New System.Drawing.Point(190, 284)
+        Me.btnOK.Location = New System.Drawing.Point(190, 297)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(75, 23)
         Me.btnOK.TabIndex = 1
@@ -48,7 +48,7 @@ Partial Class frmSettingSubPC
         '
         'btnCancel
         '
-        Me.btnCancel.Location = New System.Drawing.Point(275, 284)
+        Me.btnCancel.Location = New System.Drawing.Point(275, 297)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(75, 23)
         Me.btnCancel.TabIndex = 2
@@ -61,7 +61,7 @@ Partial Class frmSettingSubPC
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(362, 315)
+        Me.ClientSize = New System.Drawing.Size(362, 328)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.pnlSubPC)

@@ -23,14 +23,14 @@ Module Helpers
     End Function
 
     ''' <summary>Starts a program in the test folder; DISPLAY is handed on by name, as a child sometimes lost it.</summary>
-    Public Function Start(ByVal file As String, ByVal args As String) As Diagnostics.Process
+    Public Function Start(ByVal file As String, ByVal args As String, Optional ByVal onDisplay As String = Nothing) As Diagnostics.Process
         Dim psi As New Diagnostics.ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Folder}
-        psi.EnvironmentVariables("DISPLAY") = Display
+        psi.EnvironmentVariables("DISPLAY") = If(onDisplay, Display)
         Return Diagnostics.Process.Start(psi)
     End Function
 
-    Public Function Run(ByVal file As String, ByVal args As String) As String
-        Using p = Start(file, args)
+    Public Function Run(ByVal file As String, ByVal args As String, Optional ByVal onDisplay As String = Nothing) As String
+        Using p = Start(file, args, onDisplay)
             Run = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
         End Using
