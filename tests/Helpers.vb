@@ -22,7 +22,7 @@ Module Helpers
         clsDB.CloseDB(cn)
     End Function
 
-    ''' <summary>Starts a program in the test folder; DISPLAY is handed on by name, as a child sometimes lost it.</summary>
+    ''' <summary>Starts a program in the test folder, on the given display or else the runner's.</summary>
     Public Function Start(ByVal file As String, ByVal args As String, Optional ByVal onDisplay As String = Nothing) As Diagnostics.Process
         Dim psi As New Diagnostics.ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Folder}
         psi.EnvironmentVariables("DISPLAY") = If(onDisplay, Display)
