@@ -70,18 +70,18 @@ Public Class SettingControl
         Set(ByVal value As String)
             _MACAddress = value
 
-            ' Label colour depends on connection and _Active: gray or light gray when unconnected,
-            ' lime green or dark sea green when connected.
+            ' Label colour depends on connection and the check box: gray or light gray when
+            ' unconnected, lime green or dark sea green when connected.
             If value = "" Then
                 Me.lblState.Text = "未接続"
-                If _Active Then
+                If chkActive.Checked Then
                     Me.lblState.ForeColor = Color.Gray
                 Else
                     Me.lblState.ForeColor = Color.LightGray
                 End If
             Else
                 Me.lblState.Text = "接続済"
-                If _Active Then
+                If chkActive.Checked Then
                     Me.lblState.ForeColor = Color.LimeGreen
                 Else
                     Me.lblState.ForeColor = Color.DarkSeaGreen
@@ -113,7 +113,7 @@ Public Class SettingControl
     '----------------------------------------------------------------------------------------------
     Private Sub chkActive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkActive.CheckedChanged
         Try
-            ' Same colour scheme as MACAddress, but keyed on the check box rather than _Active.
+            ' Same colour scheme as MACAddress.
             Me.txtPCName.Enabled = chkActive.Checked
             Me.btnPC.Enabled = chkActive.Checked
 
@@ -177,6 +177,7 @@ Public Class SettingControl
                 End If
             End Using
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "コンピュータ名", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -18,6 +18,7 @@ Public Class clsCommon
         Dim trans As OleDbTransaction = Nothing
 
         cn = clsDB.OpenDB
+        If cn Is Nothing Then Return False
         trans = cn.BeginTransaction
         Try
             Dim dtMainPC As DataTable = Nothing
@@ -94,6 +95,7 @@ Public Class clsCommon
         Dim nRestriction As Integer
 
         cn = clsDB.OpenDB
+        If cn Is Nothing Then Return False
         trans = cn.BeginTransaction
         Try
             Dim dtRestVal As DataTable = Nothing

@@ -5,7 +5,7 @@ Public Class clsLog
     Implements IDisposable
 
     Private LogFile As String   '　ログファイル
-    Public LogText As String        '　ログベース
+    Public LogText As String = ""   '　ログベース（読めないときは空のまま）
 
 
 
@@ -155,6 +155,8 @@ Public Class clsLog
             Try
                 If ClockingOn Then strWrite = Now & " " & strWrite
                 MyFile.Write(strWrite & vbCrLf)
+                '　次の WriteLog が結果を消さないよう、ログベースにも足す
+                LogText = LogText & strWrite & vbCrLf
             Catch ex As Exception
                 blnRtn = False
             Finally

@@ -22,7 +22,10 @@ Public Class clsNetworkPC
         objManagementObjectCollection = objManagementSearcher.Get()
         For Each objManagementObject In objManagementObjectCollection
             GetMyWorkGroup = objManagementObject("Domain").ToString()
+            objManagementObject.Dispose()
         Next
+        objManagementObjectCollection.Dispose()
+        objManagementSearcher.Dispose()
 
     End Function
     Public Sub GetNetworkPC()
@@ -37,11 +40,15 @@ Public Class clsNetworkPC
             _PCNames.Clear()
         End If
 
-        For Each objPCDirectoryEntry In objDirectoryEntry.Children
-            If objPCDirectoryEntry.SchemaClassName = "Computer" Then
-                _PCNames.Add(objPCDirectoryEntry.Name)
-            End If
-        Next
-        objDirectoryEntry.Dispose()
+        Try
+            For Each objPCDirectoryEntry In objDirectoryEntry.Children
+                If objPCDirectoryEntry.SchemaClassName = "Computer" Then
+                    _PCNames.Add(objPCDirectoryEntry.Name)
+                End If
+                objPCDirectoryEntry.Dispose()
+            Next
+        Finally
+            objDirectoryEntry.Dispose()
+        End Try
     End Sub
 End Class

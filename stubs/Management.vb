@@ -5,6 +5,8 @@
 Namespace Global.System.Management
 
     Friend Class ManagementObjectSearcher
+        Implements IDisposable
+
         Public ReadOnly Property Query As New ObjectQuery
 
         Public Function [Get]() As ManagementObjectCollection
@@ -19,6 +21,9 @@ Namespace Global.System.Management
             End If
             Return coll
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Friend Class ObjectQuery
@@ -27,6 +32,10 @@ Namespace Global.System.Management
 
     Friend Class ManagementObjectCollection
         Inherits List(Of ManagementObject)
+        Implements IDisposable
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Friend Class ManagementObject

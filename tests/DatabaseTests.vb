@@ -9,6 +9,9 @@ Public Class DatabaseTests
         Assert.True(clsCommon.InitSUB())
         Assert.Equal({1L, 2L, 3L, 4L, 5L}, Query("SELECT ID FROM SubPC ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))))
         Assert.Equal("A", Query("SELECT Name FROM SubPC WHERE ID=1").Rows(0)(0))
+        IO.File.Delete(DbFile)
+        Assert.False(clsCommon.InitSUB())
+        Assert.False(clsCommon.MAC_Address_ADD())
     End Sub
 
     <Fact>
@@ -41,5 +44,15 @@ Public Class DatabaseTests
             log.WriteResult("結果", False)
         End Using
         Assert.Equal(lines.Concat({"結果"}), IO.File.ReadAllLines(LogFile, ShiftJis))
+        Using log As New clsLog("DBLog.log", True)
+            log.WriteResult("結果", False)
+            log.WriteLog("new3")
+        End Using
+        lines = IO.File.ReadAllLines(LogFile, ShiftJis)
+        Assert.EndsWith(" new3", lines(0))
+        Assert.Equal("結果", lines(1))
+        Using log As New clsLog("NoFolder\DBLog.log")
+            log.WriteLog("new4")
+        End Using
     End Sub
 End Class
