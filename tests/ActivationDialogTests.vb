@@ -1,6 +1,4 @@
 Public Class ActivationDialogTests
-    Private Const KeyPath As String = "SOFTWARE\AllaDex\dreamSimple\B"
-
     Private Shared Function Open() As Form
         Open = New fPassWord
         Open.Show()

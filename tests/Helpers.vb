@@ -7,6 +7,7 @@ Module Helpers
     Public ReadOnly Folder As String = Application.StartupPath
     Private ReadOnly Display As String = Environment.GetEnvironmentVariable("DISPLAY")
     Public ReadOnly DbFile As String = IO.Path.Combine(Folder, "B_db", "B1SimDB.mdb")
+    Public Const KeyPath As String = "SOFTWARE\AllaDex\dreamSimple\B"
 
     Public Sub FreshDatabase(ParamArray sql As String())
         IO.File.Delete(DbFile)

@@ -24,7 +24,6 @@ End Class
 Public Class StartTests
     Implements IClassFixture(Of ChildDisplay)
 
-    Private Const KeyPath As String = "SOFTWARE\AllaDex\dreamSimple\B"
     Private ReadOnly Screen As String
 
     Public Sub New(ByVal d As ChildDisplay)
