@@ -36,23 +36,23 @@ Public Class clsLog
     Public Sub WriteLog(ByVal strLog As String)
 
         Dim strBuff() As String = LogText.Split(New String() {vbCrLf}, StringSplitOptions.None)
-        Dim Key As String
+        Dim strNewLog As String
 
         '　ログ行数判定
         If strBuff.Length >= 1000 Then
-            Key = strLog & vbCrLf
+            strNewLog = strLog & vbCrLf
             For i = 0 To 998
-                Key = Key + strBuff(i) + vbCrLf
+                strNewLog = strNewLog + strBuff(i) + vbCrLf
             Next
         Else
-            Key = strLog & vbCrLf & LogText
+            strNewLog = strLog & vbCrLf & LogText
         End If
 
-        Key = Now & " " & Key
+        strNewLog = Now & " " & strNewLog
 
-        LogFileWrite(Key)
+        LogFileWrite(strNewLog)
 
-        LogText = Key
+        LogText = strNewLog
 
 
     End Sub
@@ -79,8 +79,7 @@ Public Class clsLog
 
                 LogFileObj.Close()
 
-                Dim disposable As IDisposable = LogFileObj
-                disposable.Dispose()
+                LogFileObj.Dispose()
 
             End If
 
@@ -103,16 +102,13 @@ Public Class clsLog
             Finally
                 If Not MyFile Is Nothing Then
                     MyFile.Close()
-                    Dim disposable As IDisposable = MyFile
-                    disposable.Dispose()
+                    MyFile.Dispose()
                 End If
             End Try
             Return True
 
         Catch ex As Exception
             Return False
-        Finally
-
         End Try
     End Function
 
@@ -132,8 +128,7 @@ Public Class clsLog
                 If Not MyFile Is Nothing Then
                     '　強制クロース
                     MyFile.Close()
-                    Dim disposable As IDisposable = MyFile
-                    disposable.Dispose()
+                    MyFile.Dispose()
                 End If
             End Try
 
@@ -163,8 +158,7 @@ Public Class clsLog
                 If Not MyFile Is Nothing Then
                     '　強制クロース
                     MyFile.Close()
-                    Dim disposable As IDisposable = MyFile
-                    disposable.Dispose()
+                    MyFile.Dispose()
                 End If
             End Try
 
