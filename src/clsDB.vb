@@ -46,8 +46,7 @@ Public Class clsDB
         Dim strDB As String = System.Windows.Forms.Application.StartupPath & "\B_db\" & DB_NAME
 
         Try
-            Dim strCn As String = ""
-            strCn = "Provider=Microsoft.Jet.OLEDB.4.0;"
+            Dim strCn As String = "Provider=Microsoft.Jet.OLEDB.4.0;"
             strCn = strCn & "Data Source=" & strDB & ";"
             ' The .mdb is password-protected, so Jet needs the password in the connection string.
             strCn = strCn & "Jet OLEDB:Database Password=" & strPass
@@ -62,7 +61,7 @@ Public Class clsDB
             ' Logging errors are swallowed so that the original failure still returns Nothing.
             Try
                 log = New clsLog("DBLog.log", False)
-                log.WriteLog("【OpenDB】" + ex.Message.ToString)
+                log.WriteLog("【OpenDB】" + ex.Message)
             Catch exLog As Exception
             Finally
                 If log IsNot Nothing Then
@@ -120,7 +119,7 @@ Public Class clsDB
             Dim log As clsLog = Nothing
             Try
                 log = New clsLog("DBLog.log", False)
-                log.WriteLog("【GetDataFromSql】" + ex.Message.ToString)
+                log.WriteLog("【GetDataFromSql】" + ex.Message)
             Catch exLog As Exception
             Finally
                 If log IsNot Nothing Then
@@ -130,8 +129,6 @@ Public Class clsDB
             End Try
             dt.Dispose()
             Return Nothing
-        Finally
-
         End Try
 
     End Function
@@ -149,8 +146,7 @@ Public Class clsDB
                                       Optional ByVal AllDel As Boolean = False) As Boolean
         Try
 
-            Dim cmd As New OleDbCommand(strSql, Cn, Trans)
-            Using cmd
+            Using cmd As New OleDbCommand(strSql, Cn, Trans)
                 Dim rowCnt As Integer = cmd.ExecuteNonQuery()
                 '全件削除の場合は削除行が必ず0になるのでそのパターン
                 If AllDel = True Then
@@ -169,7 +165,7 @@ Public Class clsDB
             Dim log As clsLog = Nothing
             Try
                 log = New clsLog("DBLog.log", False)
-                log.WriteLog("【UpdateData】" + ex.Message.ToString + "[" + strSql + "]")
+                log.WriteLog("【UpdateData】" + ex.Message + "[" + strSql + "]")
             Catch exLog As Exception
             Finally
                 If log IsNot Nothing Then
