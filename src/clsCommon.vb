@@ -41,14 +41,6 @@ Public Class clsCommon
                     ' are skipped.
                     For Each adp As System.Net.NetworkInformation.NetworkInterface In adpNetWorks
 
-                        Dim properties As System.Net.NetworkInformation.IPInterfaceProperties = adp.GetIPProperties()
-                        Dim ucAddrs As System.Net.NetworkInformation.UnicastIPAddressInformationCollection = properties.UnicastAddresses
-                        For Each ucAddr As System.Net.NetworkInformation.UnicastIPAddressInformation In ucAddrs
-                        Next
-                        Dim gwAddrs As System.Net.NetworkInformation.GatewayIPAddressInformationCollection = properties.GatewayAddresses
-                        For Each gwAddr As System.Net.NetworkInformation.GatewayIPAddressInformation In gwAddrs
-                        Next
-
                         Dim pa As System.Net.NetworkInformation.PhysicalAddress = adp.GetPhysicalAddress
                         If pa.ToString <> "" AndAlso pa.ToString.Length = 12 Then
                             ' UpdateData returns False on an exception or zero affected rows. One
@@ -107,7 +99,6 @@ Public Class clsCommon
                     dtRestVal.Rows.Count > 0 Then
 
                     '台数制限数を取得
-                    nRestriction = 0
                     ' Only the first SystemInfo row is read. A non-numeric Restriction makes CInt
                     ' throw, which ends in a rollback and False.
                     nRestriction = CInt(dtRestVal.Rows(0)("Restriction").ToString)
