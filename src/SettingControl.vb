@@ -164,11 +164,10 @@ Public Class SettingControl
             Using dlg As New frmPCList
                 ' The dialog receives whatever was last assigned to cNetworkPC, which is Nothing
                 ' if it was never set.
-                dlg.cNetWorkPC = _cNetworkPC
+                dlg.cNetworkPC = _cNetworkPC
                 If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' An empty pick leaves the current text as it is.
-                    If dlg.PCName = "" Then
-                    Else
+                    If dlg.PCName <> "" Then
                         txtPCName.Text = dlg.PCName
                         ' Restores normal text colour in case the placeholder colour was still
                         ' showing.
@@ -184,7 +183,7 @@ Public Class SettingControl
     '----------------------------------------------------------------------------------------------
     'イベント以外から呼ばれる関数   --------------------------------------------------------------------
     '----------------------------------------------------------------------------------------------
-#Region "Private/Protected請いての関数 -----------------------------------------------------------------------------------------------------------------------------"
+#Region "Private/Protected関数 -----------------------------------------------------------------------------------------------------------------------------"
 
 #End Region    '-------------------------------------------------------------------------------------------------------------------------
 

@@ -33,13 +33,13 @@ Public Class clsCommon
                     dtMainPC.Rows.Count <= 0 Then
 
                     '以下を追加する処理を行う
-                    Dim adpNetWorks As System.Net.NetworkInformation.NetworkInterface() _
+                    Dim adpNetworks As System.Net.NetworkInformation.NetworkInterface() _
                                                                 = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
                     ' Every interface is visited, but only those whose physical address prints as
                     ' 12 characters are stored. A 6-byte Ethernet address gives 12 hex digits with
                     ' no separators. Empty or longer addresses, such as 8-byte tunnel adapters,
                     ' are skipped.
-                    For Each adp As System.Net.NetworkInformation.NetworkInterface In adpNetWorks
+                    For Each adp As System.Net.NetworkInformation.NetworkInterface In adpNetworks
 
                         Dim pa As System.Net.NetworkInformation.PhysicalAddress = adp.GetPhysicalAddress
                         If pa.ToString <> "" AndAlso pa.ToString.Length = 12 Then

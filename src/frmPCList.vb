@@ -3,10 +3,10 @@
 ''' </summary>
 Public Class frmPCList
 
-    Private _cNetWorkPC As clsNetworkPC
-    Public WriteOnly Property cNetWorkPC As clsNetworkPC
+    Private _cNetworkPC As clsNetworkPC
+    Public WriteOnly Property cNetworkPC As clsNetworkPC
         Set(ByVal value As clsNetworkPC)
-            _cNetWorkPC = value
+            _cNetworkPC = value
         End Set
     End Property
 
@@ -19,14 +19,14 @@ Public Class frmPCList
 
     'フォームを表示する時の処理
     Private Sub frmPCList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If _cNetWorkPC Is Nothing Then
-            _cNetWorkPC = New clsNetworkPC
+        If _cNetworkPC Is Nothing Then
+            _cNetworkPC = New clsNetworkPC
         End If
         ' The network is browsed only the first time; later openings list what was found.
-        If _cNetWorkPC.PCNames Is Nothing Then
-            _cNetWorkPC.GetNetworkPC()
+        If _cNetworkPC.PCNames Is Nothing Then
+            _cNetworkPC.GetNetworkPC()
         End If
-        lstPC.Items.AddRange(_cNetWorkPC.PCNames.ToArray)
+        lstPC.Items.AddRange(_cNetworkPC.PCNames.ToArray)
     End Sub
 
     'ＯＫボタンを押した時の処理
